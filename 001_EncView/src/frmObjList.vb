@@ -21,7 +21,7 @@ Public Class frmObjList
         For i = 1 To 159
             pb.DrawString(ObjList(i), PB1.Font, Brushes.Black, 5, i * size * 1.2)
             If Not arBR(i).Color.Equals(Color.Red) Then pb.FillRectangle(arBR(i), New Rectangle(250, i * size * 1.2, 20, size))
-            If Not arPE(i).Color.Equals(Color.Red) Then pb.DrawLine(arPE(i), 300, i * size * 1.2, 400, i * size * 1.2 + 20)
+            If Not arPE(i).Color.Equals(Color.Red) Then pb.DrawLine(arPE(i), 300, i * size * 1.2F, 400, i * size * 1.2F + 20)
         Next
 
         ' Rows 160 to 200 map to Objic and ObjIcons entries 0 to 40.

@@ -487,6 +487,229 @@ Public Class frmShow
         End If
     End Sub
 #End Region
+#Region "MakeImage"
+    ''' <summary>
+    ''' Draws the loaded chart into AreasBuffer at the picture's size, w by h: areas in a first pass,
+    ''' lines and points on top of them in a second. It rebuilds the click regions (PRGts, LRGts,
+    ''' ARGts, whose ptr is the feature's index in FRIDs) and the labels (TextList).
+    ''' NewSize is True where the caller has just given the picture its size (Load and the zoom
+    ''' buttons), and the buffer is then made anew; False (Ref., the end of a pan, Save...) draws
+    ''' again into the buffer as it is. ImageFlag is False only while cmdSave draws for the file:
+    ''' the start window's progress bar and this window's read-outs are then left alone.
+    ''' Objs(OBJL).A: -1 a symbol of its own (DrawSymbol); 0 neither pen nor icon, so only an area's
+    ''' fill; 1 brush and pen, with areas hatched in HatchStyle P1 where P1 is set; 2 brush, pen and
+    ''' the class's icon; 3 as 2, with the icon recoloured by the feature's COLOUR.
+    ''' </summary>
+    Public Sub MakeImage(ByVal NewSize As Boolean)
+        tstart = Now
+        If NewSize OrElse AreasBuffer Is Nothing Then AreasBuffer = New Bitmap(w, h)
+        Dim G As Graphics = Graphics.FromImage(AreasBuffer)
+        G.SmoothingMode = SmoothingMode.AntiAlias
+        G.Clear(Color.White)
+        PRGts.Clear() : LRGts.Clear() : ARGts.Clear() : TextList.Clear()
+        ' The display scale is the ground width of the picture over its width on the screen.
+        Dim DScale As Double = ZScale / (w / G.DpiX * 0.0254)
+        If ImageFlag Then
+            txtDScale.Text = "1:" & CLng(DScale)
+            encstart.ProgressBar1.Value = encstart.ProgressBar1.Minimum
+        End If
+        For pass As Integer = 1 To 2
+            For n As Integer = 0 To FRIDs.Count - 1
+                If ImageFlag AndAlso encstart.ProgressBar1.Value < encstart.ProgressBar1.Maximum Then encstart.ProgressBar1.Value += 1
+                Dim fr As FRID = FRIDs(n)
+                If fr.PRIM < 1 OrElse fr.PRIM > 3 OrElse (fr.PRIM = 3) <> (pass = 1) Then Continue For
+                ' A feature is left out below its SCAMIN; each step of the detail level doubles it.
+                Dim scamin As Double = Val(AttrValue(fr, 133))
+                If scamin > 0 AndAlso scamin * 2 ^ NumericUpDown1.Value < DScale Then Continue For
+                DrawFeature(G, fr, n)
+            Next
+        Next
+        G.Dispose()
+        tend = Now : telapsed = tend - tstart
+        If ImageFlag Then txtTimer.Text = telapsed.TotalSeconds.ToString("0.00")
+        Picturebox1.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' The first value of an attribute of the feature, or Nothing.
+    ''' </summary>
+    Private Function AttrValue(ByVal fr As FRID, ByVal ATTL As Integer) As String
+        Return fr.ATTFs.Find(Function(a) a.ATTL = ATTL).ATVL
+    End Function
+
+    ''' <summary>
+    ''' Maps a vector's coordinates to picture pixels as DOLINE does.
+    ''' </summary>
+    Private Function ToPixel(ByVal XCOO As Integer, ByVal YCOO As Integer) As PointF
+        Return New PointF((XCOO / COMF + 180.0F - XOffs) * w * XScale, (90.0F - YCOO / COMF - YOffs) * h * YScale)
+    End Function
+
+    ''' <summary>
+    ''' The coordinates of a node, or of an edge from its begin node (TOPI 1) through its own SG2D to
+    ''' its end node (TOPI 2), reversed for ORNT 2.
+    ''' </summary>
+    Private Function Chain(ByVal sp As FSPT) As List(Of SG2D)
+        Dim vr As VRID = VRIDs(ht(sp.NAME))
+        Dim pts As New List(Of SG2D)(vr.SG2Ds)
+        For Each vp As VRPT In vr.VRPTs
+            Dim node As SG2D = VRIDs(ht(vp.NAME)).SG2Ds(0)
+            If vp.TOPI = 1 Then pts.Insert(0, node) Else If vp.TOPI = 2 Then pts.Add(node)
+        Next
+        If sp.ORNT = 2 Then pts.Reverse()
+        Return pts
+    End Function
+
+    ''' <summary>
+    ''' Puts the feature's edges into Pa, one figure for each run of edges that join; an area's
+    ''' figure is closed where the ring comes back to its start.
+    ''' </summary>
+    Private Sub AddEdges(ByVal Pa As GraphicsPath, ByVal fr As FRID)
+        Dim run As New List(Of SG2D)
+        For Each sp As FSPT In fr.FSPTs
+            Dim pts As List(Of SG2D) = Chain(sp)
+            If run.Count > 0 AndAlso Not run(run.Count - 1).Equals(pts(0)) Then AddRun(Pa, run, fr.PRIM = 3)
+            run.AddRange(pts)
+            If fr.PRIM = 3 AndAlso run.Count > 2 AndAlso run(0).Equals(run(run.Count - 1)) Then AddRun(Pa, run, True)
+        Next
+        AddRun(Pa, run, fr.PRIM = 3)
+    End Sub
+
+    Private Sub AddRun(ByVal Pa As GraphicsPath, ByVal run As List(Of SG2D), ByVal Closed As Boolean)
+        If run.Count > 1 Then
+            Pa.StartFigure()
+            Pa.AddLines(run.ConvertAll(Function(s) ToPixel(s.XCOO, s.YCOO)).ToArray)
+            If Closed Then Pa.CloseFigure()
+        End If
+        run.Clear()
+    End Sub
+
+    Private Sub AddRegion(ByVal Rgts As List(Of RegionEntry), ByVal n As Integer, ByVal reg As Region)
+        Dim re As RegionEntry
+        re.ptr = n : re.reg = reg
+        Rgts.Add(re)
+    End Sub
+
+    ''' <summary>
+    ''' Draws one feature, registers its region and its label. Meta and collection classes (above
+    ''' 160) have no pen or symbol and only get their regions.
+    ''' </summary>
+    Private Sub DrawFeature(ByVal G As Graphics, ByVal fr As FRID, ByVal n As Integer)
+        Dim o As Integer = fr.OBJL
+        Dim A As Integer = If(o > 160, 0, Objs(o).A)
+        Dim label As String = AttrValue(fr, 116)
+        Dim at As PointF
+        Select Case fr.PRIM
+            Case 1
+                For Each sp As FSPT In fr.FSPTs
+                    Dim vr As VRID = VRIDs(ht(sp.NAME))
+                    If o = 129 Then
+                        For Each s3 As SG3D In vr.SG3Ds
+                            at = ToPixel(s3.XCOO, s3.YCOO)
+                            Dim t As String = (s3.VE3D / SOMF).ToString("0.#")
+                            Dim sz As SizeF = G.MeasureString(t, Fs)
+                            Dim box As New RectangleF(at.X - sz.Width / 2, at.Y - sz.Height / 2, sz.Width, sz.Height)
+                            G.DrawString(t, Fs, BRt, box.Location)
+                            AddRegion(PRGts, n, New Region(box))
+                        Next
+                    Else
+                        at = ToPixel(vr.SG2Ds(0).XCOO, vr.SG2Ds(0).YCOO)
+                        DrawSymbol(G, fr, A, CInt(at.X), CInt(at.Y))
+                        AddRegion(PRGts, n, New Region(New Rectangle(CInt(at.X) - 8, CInt(at.Y) - 8, 16, 16)))
+                    End If
+                Next
+                at.X += 8
+            Case 2
+                PA2.Reset()
+                AddEdges(PA2, fr)
+                If A <> 0 Then
+                    If InStr(LLIST, "*" & o & "*") > 0 Then
+                        PL.DrawPatternLine(G, New Pen(arPE(o).Color, 8), PA2, LinePattern(o))
+                    Else
+                        G.DrawPath(arPE(o), PA2)
+                        Select Case o
+                            Case 52 : TickXDraw(G, PA2, arPE(o))            ' fence
+                            Case 106 : TickIDraw(G, PA2, arPE(o))           ' railway
+                            Case 108 : TickVDraw(G, PA2, arPE(o))           ' route centreline
+                            Case 126 : TickLDraw(G, arPE(o), PA2)           ' slope topline
+                        End Select
+                    End If
+                End If
+                Dim wide As GraphicsPath = CType(PA2.Clone, GraphicsPath)
+                wide.Widen(rPE1)
+                AddRegion(LRGts, n, New Region(wide))
+                at = PA2.PathPoints(0)
+            Case 3
+                PA1.Reset()
+                AddEdges(PA1, fr)
+                If o <= 160 Then
+                    G.FillPath(arBR(o), PA1)
+                    If InStr(ALIST, "*" & o & "*") > 0 Then G.FillPath(BRh, PA1)
+                    If A = 1 AndAlso Objs(o).P1 > 0 Then G.FillPath(New HatchBrush(Objs(o).P1, arPE(o).Color, Color.Transparent), PA1)
+                    If A <> 0 Then G.DrawPath(arPE(o), PA1)
+                End If
+                AddRegion(ARGts, n, New Region(PA1))
+                Dim bounds As RectangleF = PA1.GetBounds
+                at = New PointF(bounds.X + bounds.Width / 2, bounds.Y + bounds.Height / 2)
+        End Select
+        If label <> "" Then
+            Dim TI As TextItem
+            TI.x = at.X : TI.y = at.Y : TI.t = label
+            TextList.Add(TI)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The pattern of each LLIST class.
+    ''' </summary>
+    Private Function LinePattern(ByVal OBJL As Integer) As PatternLine.PatternType
+        Select Case OBJL
+            Case 21, 93 : Return PatternLine.PatternType.TickSolid              ' overhead cable, pipeline
+            Case 22 : Return PatternLine.PatternType.WaveSine                   ' submarine cable
+            Case 53, 99 : Return PatternLine.PatternType.ArrowForwardDash       ' ferry route, radar line
+            Case 85, 109 : Return PatternLine.PatternType.ArrowForwardSolid     ' navigation line, track
+            Case Else : Return PatternLine.PatternType.WaveTriangle             ' fishing facility, pontoon, vegetation
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' The point symbol of a feature, centred on sx, sy. Classes with A = -1 take theirs from an image
+    ''' list by the shape or category attribute that the list is named after, rocks and wrecks from
+    ''' the Objic codes above 402, lights the light icon in the light's colour.
+    ''' </summary>
+    Private Sub DrawSymbol(ByVal G As Graphics, ByVal fr As FRID, ByVal A As Integer, ByVal sx As Integer, ByVal sy As Integer)
+        Dim colour As Integer = Val(AttrValue(fr, 75))
+        If colour = 0 Then colour = -1
+        Dim lst As ImageList = CATMISC, ATTL As Integer
+        Select Case A
+            Case 0 : Exit Sub
+            Case 1, 2 : ShowIco(G, sx, sy, fr.OBJL, -1) : Exit Sub
+            Case 3 : ShowIco(G, sx, sy, fr.OBJL, colour) : Exit Sub
+        End Select
+        Select Case fr.OBJL
+            Case 75 : ShowIco(G, sx, sy, 75, colour) : Exit Sub
+            Case 153                                                 ' WATLEV: awash, covers and uncovers, submerged
+                Dim v As String = AttrValue(fr, 187)
+                ShowIco(G, sx, sy, If(v = "5", 1531, If(v = "4", 1532, 1530)), -1) : Exit Sub
+            Case 159                                                 ' CATWRK: dangerous, showing, sunken
+                Dim v As String = AttrValue(fr, 71)
+                ShowIco(G, sx, sy, If(v = "2", 1590, If(v = "4" OrElse v = "5", 1591, 1592)), -1) : Exit Sub
+            Case 5 To 9 : lst = BC_Shapes : ATTL = 2                 ' BCNSHP
+            Case 14 To 19 : lst = By_Shapes : ATTL = 4               ' BOYSHP
+            Case 39, 144 : lst = TopShapes : ATTL = 171              ' TOPSHP
+            Case 74 : lst = CATLMK : ATTL = 35
+            Case 86 : lst = CATOBS : ATTL = 42
+            Case 156 : lst = CATWID : ATTL = 69                      ' CATWAT
+            Case 158 : lst = CATWID : ATTL = 70                      ' CATWED
+            Case 84 : ATTL = 40                                      ' CATMOR
+            Case 97 : ATTL = 48                                      ' CATPRA
+            Case 125 : ATTL = 63                                     ' CATSIL
+            Case 155 : ATTL = 68                                     ' CATVEG
+            Case 160 : ATTL = 188                                    ' CAT_TS
+        End Select
+        Dim i As Integer = Math.Min(Val(AttrValue(fr, ATTL)), lst.Images.Count - 1)
+        G.DrawImage(lst.Images(i), sx - 8, sy - 8, 16, 16)
+    End Sub
+#End Region
 #Region "Object Icons"
     Private Sub ShowIco(ByRef gr As Graphics, ByVal sx As Integer, ByVal sy As Integer, ByVal o As Integer, ByVal F As Integer)
         ' Static, so one ImageAttributes is shared by every call, separate from the field of the

@@ -120,6 +120,55 @@ Public Class PatternLine
     Private LN As List(Of StripeSet())
 
     ''' <summary>
+    ''' Fills LN with one stripe list per PatternType, in the enum's order, and sizes FontArray for
+    ''' InitFont. The lists have five equal bands across the pen width, two on either side of the
+    ''' middle one. A tick is a short dash every 3 pen widths; offsets that change from band to band
+    ''' lean the ticks (a positive offset moves a dash back along the line), cross them or bend them
+    ''' into a wave.
+    ''' </summary>
+    Public Sub New()
+        ReDim FontArray(255, 12)
+        Dim E As New StripeSet(Drawing2D.DashStyle.Custom, Nothing, True, 0)
+        Dim T As StripeSet = Band(New Single() {0.2, 2.8}, 0)
+        Dim X1 As StripeSet = Band(New Single() {0.2, 0.6, 0.2, 2.0}, 0.4)
+        Dim X2 As StripeSet = Band(New Single() {0.2, 0.2, 0.2, 2.4}, 0.2)
+        ' The bands on either side of the line, for each shape from TickSolid to ArrowReverseDash.
+        Dim Sides()() As StripeSet = {New StripeSet() {T, T, T, T}, New StripeSet() {X1, X2, X2, X1}, _
+            New StripeSet() {T, T, E, E}, New StripeSet() {E, E, T, T}, _
+            New StripeSet() {Lean(-0.4), Lean(-0.2), E, E}, New StripeSet() {Lean(0.4), Lean(0.2), E, E}, _
+            New StripeSet() {E, E, Lean(-0.2), Lean(-0.4)}, New StripeSet() {E, E, Lean(0.2), Lean(0.4)}, _
+            New StripeSet() {Lean(0.4), Lean(0.2), Lean(0.2), Lean(0.4)}, New StripeSet() {Lean(-0.4), Lean(-0.2), Lean(-0.2), Lean(-0.4)}}
+        Dim Solid As New StripeSet(Drawing2D.DashStyle.Solid, Nothing, True, 0)
+        Dim Dash As New StripeSet(Drawing2D.DashStyle.Dash, Nothing, True, 0)
+        LN = New List(Of StripeSet())
+        For Each S As StripeSet() In Sides
+            LN.Add(New StripeSet() {S(0), S(1), Solid, S(2), S(3)})
+            LN.Add(New StripeSet() {S(0), S(1), Dash, S(2), S(3)})
+        Next
+        ' TickOffset: the right-hand ticks fall half a period after the left-hand ones.
+        LN.Add(New StripeSet() {T, T, Solid, Lean(1.5), Lean(1.5)})
+        ' The waves have a period of 3 pen widths; each band holds the pieces of the wave that
+        ' pass through it.
+        LN.Add(New StripeSet() {Band(New Single() {0.6, 2.4}, -1.2), Band(New Single() {0.3, 0.6, 0.3, 1.8}, -0.9), _
+            Band(New Single() {0.3, 1.2, 0.3, 1.2}, -0.6), Band(New Single() {0.3, 1.8, 0.3, 0.6}, -0.3), Band(New Single() {0.6, 2.4}, 0.3)})
+        Dim Half() As Single = {1.5, 1.5}
+        Dim Edge As StripeSet = Band(New Single() {0.2, 1.3}, 0.1)
+        LN.Add(New StripeSet() {Band(Half, 0), Edge, Edge, Edge, New StripeSet(Drawing2D.DashStyle.Custom, Half, False, 0)})
+        LN.Add(New StripeSet() {Band(New Single() {0.89, 2.11}, -0.31), Band(New Single() {0.21, 0.89, 0.21, 1.69}, -0.1), _
+            Band(New Single() {0.19, 1.31, 0.19, 1.31}, 0.1), Band(New Single() {0.21, 0.89, 0.21, 1.69}, -1.6), Band(New Single() {0.89, 2.11}, -1.81)})
+        ' The Custom slot draws a plain line until CustomPattern replaces it.
+        LN.Add(New StripeSet() {Solid})
+    End Sub
+
+    Private Shared Function Band(ByVal Pattern() As Single, ByVal Offset As Single) As StripeSet
+        Return New StripeSet(Drawing2D.DashStyle.Custom, Pattern, True, Offset)
+    End Function
+
+    Private Shared Function Lean(ByVal Offset As Single) As StripeSet
+        Return Band(New Single() {0.2, 2.8}, Offset)
+    End Function
+
+    ''' <summary>
     ''' Strokes pt once per stripe of the selected pattern. Each pass uses a clone of pn narrowed to
     ''' that stripe's band of the width. pn itself is never modified, so the caller keeps ownership
     ''' of it. pat must be a valid index into LN, and the selected stripe list must not be Nothing.
