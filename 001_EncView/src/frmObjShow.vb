@@ -194,9 +194,9 @@ jmp:
         ElseIf e.Node.Text.StartsWith("Textual description: ") Then
             InfShow = New Form8
             strFilename = encstart.txtDATFile.Text
-            j = InStrRev(strFilename, "\")
+            j = InStrRev(strFilename, IO.Path.DirectorySeparatorChar)
             ' The file name after the 21-character prefix is taken relative to the folder of the
-            ' DAT file. With no backslash, the name is used alone.
+            ' DAT file. With no folder separator, the name is used alone.
             strFilename = Mid(strFilename, 1, j) & Mid(e.Node.Text, 22)
             InfShow.Text = strFilename
             maxWidth = 0
@@ -221,7 +221,7 @@ jmp:
         ElseIf e.Node.Text.StartsWith("Pictorial representation: ") Then
             Imgshow = New frmImgShow
             strFilename = encstart.txtDATFile.Text
-            j = InStrRev(strFilename, "\")
+            j = InStrRev(strFilename, IO.Path.DirectorySeparatorChar)
             ' 26 characters of prefix are removed.
             strFilename = Mid(strFilename, 1, j) & Mid(e.Node.Text, 27)
             Imgshow.Text = strFilename

@@ -634,8 +634,15 @@ Public Class frmShow
                         End Select
                     End If
                 End If
-                Dim wide As GraphicsPath = CType(PA2.Clone, GraphicsPath)
-                wide.Widen(rPE1)
+                ' The line's region is each segment widened to rPE1's width by hand, since libgdiplus
+                ' has no GraphicsPath.Widen.
+                Dim wide As New GraphicsPath(FillMode.Winding), p() As PointF = PA2.PathPoints, t() As Byte = PA2.PathTypes
+                For i As Integer = 1 To p.Length - 1
+                    Dim d As Single = Math.Sqrt((p(i).X - p(i - 1).X) ^ 2 + (p(i).Y - p(i - 1).Y) ^ 2) * 2 / rPE1.Width
+                    If (t(i) And 7) <> 1 OrElse d = 0 Then Continue For
+                    Dim nx As Single = (p(i - 1).Y - p(i).Y) / d, ny As Single = (p(i).X - p(i - 1).X) / d
+                    wide.AddPolygon({New PointF(p(i - 1).X + nx, p(i - 1).Y + ny), New PointF(p(i).X + nx, p(i).Y + ny), New PointF(p(i).X - nx, p(i).Y - ny), New PointF(p(i - 1).X - nx, p(i - 1).Y - ny)})
+                Next
                 AddRegion(LRGts, n, New Region(wide))
                 at = PA2.PathPoints(0)
             Case 3
@@ -748,7 +755,7 @@ Public Class frmShow
         For Each Nf In Split(encstart.txtDATFile.Text, ";")
             'Nf is path to CATALOG.xxx file
             'get just the name of the file
-            i = InStrRev(Nf, "\")
+            i = InStrRev(Nf, IO.Path.DirectorySeparatorChar)
             Nf = Trim(Mid(Nf, i + 1))
 
             For Each tq As CATD In CATDs
