@@ -70,7 +70,7 @@ Public Class JobTests
                 Assert.Equal(27, VRIDs.FindAll(Function(v) v.ID <> "").Count)
                 Assert.Equal(-1, Feature(15))
                 Assert.Equal(74, FRIDs(Feature(23)).OBJL)
-                Assert.Equal("No 1 Port Buoy", FRIDs(Feature(12)).ATTFs.Find(Function(a) a.ATTL = 116).ATVL)
+                Assert.Equal("No 1 Port Buoy", AttributeOf(12, 116))
                 Assert.True(MapShow.Visible)
             End Sub)
     End Sub
@@ -144,7 +144,7 @@ Public Class JobTests
                 encstart.cmdQLoad.PerformClick()
                 Assert.True(File.Exists(Path.Combine(dir, "TESTCELL.DAT")))
                 Assert.Equal(ids, FRIDs.ConvertAll(Function(f) f.ID))
-                Assert.Equal("No 1 Port Buoy", FRIDs(Feature(12)).ATTFs.Find(Function(a) a.ATTL = 116).ATVL)
+                Assert.Equal("No 1 Port Buoy", AttributeOf(12, 116))
                 Assert.True(MapShow.Visible)
             End Sub)
     End Sub

@@ -8,10 +8,6 @@ Imports System.IO
 <Collection("UI")>
 Public Class RuleTests
 
-    Private Shared Function Attribute(ByVal Fidn As Integer, ByVal ATTL As Integer) As String
-        Return FRIDs(Feature(Fidn)).ATTFs.Find(Function(a) a.ATTL = ATTL).ATVL
-    End Function
-
     ''' <summary>
     ''' Sets attribute ATTL of a feature, adding it where the feature has none.
     ''' </summary>

@@ -89,11 +89,13 @@ Public Module Ui
     ''' A private field of an object, looked up through its base types.
     ''' </summary>
     Public Function FieldOf(ByVal Target As Object, ByVal Name As String) As Object
+        Dim f As FieldInfo = Nothing
         Dim t As Type = Target.GetType
-        Do While t.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly) Is Nothing
+        Do While f Is Nothing
+            f = t.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
             t = t.BaseType
         Loop
-        Return t.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).GetValue(Target)
+        Return f.GetValue(Target)
     End Function
 
     ''' <summary>
@@ -196,7 +198,7 @@ Public Module Ui
     ''' </summary>
     Public Function SelectCell() As String
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            If f IsNot encstart AndAlso f IsNot Nothing Then f.Close()
+            If f IsNot encstart Then f.Close()
         Next
         encstart.Show()
         Dim dir As String = CopySet()
@@ -225,5 +227,12 @@ Public Module Ui
     ''' </summary>
     Public Function Feature(ByVal Fidn As Integer) As Integer
         Return FRIDs.FindIndex(Function(f) f.RCID = Fidn)
+    End Function
+
+    ''' <summary>
+    ''' The value of attribute ATTL of the feature with FOID FIDN Fidn.
+    ''' </summary>
+    Public Function AttributeOf(ByVal Fidn As Integer, ByVal ATTL As Integer) As String
+        Return FRIDs(Feature(Fidn)).ATTFs.Find(Function(a) a.ATTL = ATTL).ATVL
     End Function
 End Module
