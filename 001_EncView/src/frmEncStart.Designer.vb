@@ -303,7 +303,7 @@ Partial Public Class frmEncStart
         '
         'HelpProvider1
         '
-        Me.HelpProvider1.HelpNamespace = "D:\DevNET\Enc\enc\EncHelp.chm"
+        Me.HelpProvider1.HelpNamespace = "EncHelp.chm"
         '
         'cmdLLExport
         '

@@ -233,20 +233,24 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job16_HelpHandsTheHelpFileToTheViewer()
-        Dim log As String = Path.GetTempFileName
-        File.Delete(log)
-        Environment.SetEnvironmentVariable("HELPVIEWER_LOG", log)
-        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(Ui).Assembly.Location), "..", "..", "..", "..", "..", "stubs", "helpviewer.sh")))
+        ' A viewer of the test's own that records the help file it is given.
+        Dim folder As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
+        IO.Directory.CreateDirectory(folder)
+        Dim viewer As String = Path.Combine(folder, "viewer.sh")
+        Dim log As String = Path.Combine(folder, "viewer.log")
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "printf '%s' ""$1"" > """ & log & """" & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
         Run(Sub()
                 encstart.Show()
                 encstart.cmdHelp.PerformClick()
             End Sub)
         For i As Integer = 1 To 50
-            If File.Exists(log) Then Exit For
+            If File.Exists(log) AndAlso File.ReadAllText(log) <> "" Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        ' Mono hands the viewer the designer's path with its backslashes turned into slashes.
-        Assert.Contains("help viewer stand-in: " & encstart.HelpProvider1.HelpNamespace.Replace("\", "/") & " (not found)", File.ReadAllText(log))
+        Assert.Equal("EncHelp.chm", File.ReadAllText(log))
+        Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(GetType(frmEncStart).Assembly.Location), "EncHelp.chm")))
     End Sub
 
     <Fact>
