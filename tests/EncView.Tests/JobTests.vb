@@ -234,10 +234,8 @@ Public Class JobTests
     <Fact>
     Public Sub Job16_HelpHandsTheHelpFileToTheViewer()
         ' A viewer of the test's own that records the help file it is given.
-        Dim folder As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
-        IO.Directory.CreateDirectory(folder)
-        Dim viewer As String = Path.Combine(folder, "viewer.sh")
-        Dim log As String = Path.Combine(folder, "viewer.log")
+        Dim viewer As String = Path.GetTempFileName
+        Dim log As String = Path.GetTempFileName
         File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "printf '%s' ""$1"" > """ & log & """" & vbLf)
         Process.Start("chmod", "+x " & viewer).WaitForExit()
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
@@ -246,7 +244,7 @@ Public Class JobTests
                 encstart.cmdHelp.PerformClick()
             End Sub)
         For i As Integer = 1 To 50
-            If File.Exists(log) AndAlso File.ReadAllText(log) <> "" Then Exit For
+            If File.ReadAllText(log) <> "" Then Exit For
             Threading.Thread.Sleep(100)
         Next
         Assert.Equal("EncHelp.chm", File.ReadAllText(log))
