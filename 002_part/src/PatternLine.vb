@@ -293,9 +293,9 @@ Public Class PatternLine
                         PL.DashPattern = CType(TempArray.Clone, Single())
                         ' Same length rule as above, but using the adjusted offset. For example,
                         ' width 1, period 10 and Offset 0 give an offset of -2 and a threshold of
-                        ' 5. There is no zero-offset shortcut here: if Offset equals the first
-                        ' entry, the ratio is infinite and a two-point line is not drawn.
-                        If PenLength < 0 OrElse PenLength > PL.Width * (ReverseLength / Math.Abs(PL.DashOffset)) Then
+                        ' 5. As above, an adjusted offset of 0 (Offset equal to the first entry)
+                        ' always draws.
+                        If PL.DashOffset = 0 OrElse PenLength < 0 OrElse PenLength > PL.Width * (ReverseLength / Math.Abs(PL.DashOffset)) Then
                             g.DrawPath(PL, pt)
                         End If
                     End If
