@@ -305,14 +305,15 @@ Public Module Module1
         Public COMT As String
 
         Public Shadows Function ToString() As String()
-            Dim t(6) As String
+            Dim t(7) As String
             t(0) = "RPID:" + RPID.ToString
             t(1) = "RYCO:" + RYCO.ToString
             t(2) = "RXCO:" + RXCO.ToString
             t(3) = "CURP:" + CURP.ToString
-            t(4) = "FPMF:" + RXVL.ToString
-            t(5) = "RYVL:" + RYVL.ToString
-            t(6) = "COMT:" + CStr(IIf(COMT <> "", COMT, "<nothing>"))
+            t(4) = "FPMF:" + FPMF.ToString
+            t(5) = "RXVL:" + RXVL.ToString
+            t(6) = "RYVL:" + RYVL.ToString
+            t(7) = "COMT:" + CStr(IIf(COMT <> "", COMT, "<nothing>"))
             Return t
         End Function
     End Structure
@@ -946,7 +947,7 @@ Public Module Module1
         Objs(18).A = -1
         Objs(19).A = -1
 
-        Objs(25).A = 1 : Objs(27).P1 = 8
+        Objs(25).A = 1 : Objs(25).P1 = 8
         Objs(27).A = 1 : Objs(27).P1 = 3
         Objs(28).A = 0
         Objs(29).A = 2
@@ -954,10 +955,10 @@ Public Module Module1
         Objs(33).A = 0
         Objs(35).A = 2
         Objs(36).A = 0
-        Objs(38).A = 1 : Objs(27).P1 = 8
+        Objs(38).A = 1 : Objs(38).P1 = 8
         Objs(39).A = -1
 
-        Objs(44).A = 1 : Objs(27).P1 = 7
+        Objs(44).A = 1 : Objs(44).P1 = 7
 
         Objs(48).A = 2
         Objs(55).A = 2
@@ -970,7 +971,7 @@ Public Module Module1
         Objs(67).A = 1
 
         ' This is the last write to Objs(27).P1 in this routine, so its final value is 7. The
-        ' earlier assignments to Objs(27).P1 above are overwritten.
+        ' earlier assignment of 3 to Objs(27).P1 above is overwritten.
         Objs(27).P1 = 7
 
 
@@ -1589,9 +1590,10 @@ Public Module Module1
                    + Math.Sin(lat1rad) * Math.Sin(lat2rad))
         ' cosd holds the central angle itself, not a cosine. Atan(Sqrt(1 - x²) / x) equals Acos(x)
         ' for x > 0 and Acos(x) - π for x < 0, and the next line corrects the second case. At x =
-        ' 0 the division gives +Infinity and Atan returns π/2, so no exception is raised.
-        cosd = Math.Atan(Math.Sqrt(1 - acosarg * acosarg) / acosarg)
-        If cosd <= 0 Then cosd = Math.PI + cosd
+        ' 0 the division gives +Infinity and Atan returns π/2, so no exception is raised. Rounding
+        ' can put x just past 1 (identical points), so the square root is taken of no less than 0.
+        cosd = Math.Atan(Math.Sqrt(Math.Max(0, 1 - acosarg * acosarg)) / acosarg)
+        If acosarg < 0 Then cosd = Math.PI + cosd
         ' 3440 is the Earth's mean radius in nautical miles, so the radius times the angle in
         ' radians is the arc length.
         Dist = 3440 * cosd
@@ -1602,14 +1604,15 @@ Public Module Module1
 
         Try
             ' Same Atan form of Acos as for the distance. cosb = 0 gives +Infinity inside Atan and
-            ' so π/2, a due east or west bearing.
-            az = Math.Atan(Math.Sqrt(1 - cosb * cosb) / cosb)
+            ' so π/2, a due east or west bearing; a due north or south target puts cosb at ±1 or
+            ' just past it.
+            az = Math.Atan(Math.Sqrt(Math.Max(0, 1 - cosb * cosb)) / cosb)
         Catch ex As Exception
             az = 0
         End Try
 
-        ' Negative results, which come from cosb < 0, are moved into 0..π.
-        If az <= 0 Then az = az + Math.PI
+        ' Results for cosb < 0, which Atan gives as negative, are moved into 0..π.
+        If cosb < 0 Then az = az + Math.PI
         ' The Acos step only reaches 0..π. A target to the west, where the sine of the longitude
         ' difference is negative, is mirrored to 2π - az, which gives bearings from 180 to 360
         ' degrees.

@@ -52,7 +52,7 @@ Public Class cMorse
         MorseTable(35) = New Boolean() {True, False, True, False}
         MorseTable(36) = New Boolean() {True, False, False}
         MorseTable(37) = New Boolean() {False}
-        MorseTable(38) = New Boolean() {False, False, True, True}
+        MorseTable(38) = New Boolean() {False, False, True, False}
         MorseTable(39) = New Boolean() {True, True, False}
         MorseTable(40) = New Boolean() {False, False, False, False}
         MorseTable(41) = New Boolean() {False, False}
@@ -136,7 +136,7 @@ Public Class cMorse
             Return m_value
         End Get
         Set(ByVal value As Char)
-            m_value = c
+            m_value = value
         End Set
     End Property
 

@@ -440,7 +440,7 @@ Partial Public Class frmEncStart
 
         'Update the display settings from the DSPM collection
         'They should all be the same, but we'll use the first.
-        If DSPMs.Count >= 0 Then
+        If DSPMs.Count > 0 Then
             DSPM = DSPMs(0)
             COMF = DSPM.COMF : SOMF = DSPM.SOMF : CSCL = DSPM.CSCL : HUNI = DSPM.HUNI : DUNI = DSPM.DUNI
         End If
@@ -674,14 +674,14 @@ Partial Public Class frmEncStart
         If DSPM.ID <> P Then Debugger.Break() 'It's the last one in the list.
         For I = 0 To D.Count - 1
             Select Case D(I).DSC
-                Case "DSTR" : DSPM.DSPRPROJ = D(I).TAG
-                Case "PROJ" : DSPM.DSPRPRP1 = D(I).TAG
-                Case "PRP1" : DSPM.DSPRPRP2 = D(I).TAG
-                Case "PRP2" : DSPM.DSPRPRP3 = D(I).TAG
-                Case "PRP3" : DSPM.DSPRPRP4 = D(I).TAG
-                Case "PRP4" : DSPM.DSPRFEAS = D(I).TAG
-                Case "FEAS" : DSPM.DSPRFNOR = D(I).TAG
-                Case "FNOR" : DSPM.DSPRFPMF = D(I).TAG
+                Case "PROJ" : DSPM.DSPRPROJ = D(I).TAG
+                Case "PRP1" : DSPM.DSPRPRP1 = D(I).TAG
+                Case "PRP2" : DSPM.DSPRPRP2 = D(I).TAG
+                Case "PRP3" : DSPM.DSPRPRP3 = D(I).TAG
+                Case "PRP4" : DSPM.DSPRPRP4 = D(I).TAG
+                Case "FEAS" : DSPM.DSPRFEAS = D(I).TAG
+                Case "FNOR" : DSPM.DSPRFNOR = D(I).TAG
+                Case "FPMF" : DSPM.DSPRFPMF = D(I).TAG
                 Case "COMT" : DSPM.DSPRCOMT = D(I).TAG
             End Select
         Next
@@ -757,7 +757,7 @@ Partial Public Class frmEncStart
             Select Case D(I).DSC
                 Case "*NAME"
                     A = Split(D(I).TAG, ",")
-                    VRPT.NAME = A(0) & Trim(Str(Val(A(2)) * 256) + Val(A(1)))
+                    VRPT.NAME = A(0) & Trim(Str(((Val(A(4)) * 256 + Val(A(3))) * 256 + Val(A(2))) * 256 + Val(A(1))))
                 Case "ORNT" : VRPT.ORNT = D(I).TAG
                 Case "USAG" : VRPT.USAG = D(I).TAG
                 Case "TOPI" : VRPT.TOPI = D(I).TAG
@@ -898,7 +898,7 @@ Partial Public Class frmEncStart
                     Tx = Trim(CType(A(1), Integer) * 256 + CType(A(0), Integer))
                     J = 0
                     For K = 5 To 2 Step -1
-                        J = J * 256 + CType(A(K), Integer)
+                        J = (J << 8) Or CType(A(K), Integer)
                     Next
                     Tx &= Trim(J)
                     Tx &= Trim(CType(A(7), Integer) * 256 + CType(A(6), Integer))
@@ -935,7 +935,7 @@ Partial Public Class frmEncStart
             Select Case D(I).DSC
                 Case "*NAME"
                     A = Split(D(I).TAG, ",")
-                    FSPT.NAME = A(0) & Trim(CInt(Str(Val(A(2)) * 256)) + Val(A(1)))
+                    FSPT.NAME = A(0) & Trim(Str(((Val(A(4)) * 256 + Val(A(3))) * 256 + Val(A(2))) * 256 + Val(A(1))))
                 Case "ORNT" : FSPT.ORNT = D(I).TAG
                 Case "USAG" : FSPT.USAG = D(I).TAG
                 Case "MASK" : FSPT.MASK = D(I).TAG
@@ -1161,7 +1161,7 @@ Partial Public Class frmEncStart
         Debugger.Break()
         P += 1
         Dim Mx(1) As Byte
-        Mx(0) = B(P)
+        Mx(0) = B(P - 1)
         Mx(1) = 0
         Return BitConverter.ToInt16(Mx, 0).ToString()
     End Function
@@ -1290,7 +1290,14 @@ Partial Public Class frmEncStart
         Hld = New Holdall
         Me.Cursor = Cursors.WaitCursor
 
-        Hld = CType(Bx.Deserialize(fs), Holdall)
+        Try
+            Hld = CType(Bx.Deserialize(fs), Holdall)
+        Catch ex As Exception
+            MsgBox("File load error: " & ex.ToString)
+            Me.Cursor = Cursors.Default
+            fs.Close()
+            Exit Sub
+        End Try
 
         fs.Close()
         CATDs = Hld.CATDS
@@ -1362,6 +1369,7 @@ Partial Public Class frmEncStart
         Catch ex As Exception
             MsgBox("File save error: " & ex.ToString)
             Me.Cursor = Cursors.Default
+            fs.Close()
             Exit Sub
         End Try
 
@@ -1380,7 +1388,14 @@ Partial Public Class frmEncStart
         Dim P As Integer = InStrRev(FN, ".")
         FN = Mid(FN, 1, P - 1) & ".XML"
         ' Create a new instance of  a stream to read from.
-        Dim fs As New FileStream(FN, FileMode.Open)
+        Dim fs As FileStream
+        Try
+            fs = New FileStream(FN, FileMode.Open)
+        Catch ex As Exception
+            MsgBox("File access error : XML file not found " & FN)
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End Try
 
         ' Construct an XmlSerializer for HoldAll
         xs = New XmlSerializer(GetType(Holdall))
@@ -1485,7 +1500,7 @@ Partial Public Class frmEncStart
         'and this kicks off another select after the catalogue has been selected and reset the object pointers.
         ExecSelect()
         P = InStrRev(txtDATFile.Text, ";")      'Parse out the orignaly file name selected from the catalogue
-        Fil = Trim(txtDATFile.Text.Substring(P + 1))
+        Fil = Trim(txtDATFile.Text.Substring(P))
         If Fil = "" Then
             MsgBox("Select a file from the catalog before opening a file.")
             Exit Sub

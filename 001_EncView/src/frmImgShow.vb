@@ -7,4 +7,9 @@ Public Class frmImgShow
         PictureBox1.Image = System.Drawing.Image.FromFile(Me.Text)
     End Sub
 
+    Private Sub frmImgShow_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Releases the picture and so its file.
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
+    End Sub
+
 End Class

@@ -38,11 +38,13 @@ Public Class frmLList
         For Tpsn = 0 To FRIDs.Count - 1
             FR = FRIDs.Item(Tpsn)
             If FR.OBJL = 75 Then
-                ' rowdata is cleared once per feature, not once per spatial pointer.
+                ' rowdata is cleared once per feature; the comment column, which is appended to, once
+                ' per spatial pointer as well.
                 For i = 0 To 15
                     rowdata(i) = ""
                 Next
                 For Each FSP In FR.FSPTs
+                    rowdata(15) = ""
                     vr = VRIDs.Item(CInt(ht.Item(FSP.NAME)))
 
                     ' Only the first SG2D of the vector is used, scaled down by COMF.
@@ -115,14 +117,14 @@ Public Class frmLList
                         seq(0) = ""
                         If grpStr <> "" Then
                             ' The group string is split on ")(" and the brackets are trimmed, so
-                            ' "(2)(1)" gives "2" and "1". The first number is the flash count. Val
-                            ' gives 0 for an empty group.
+                            ' "(2)(1)" gives "2" and "1". The first number is the flash count. An
+                            ' empty group, "()", is a single flash.
                             seq = System.Text.RegularExpressions.Regex.Split(grpStr, "\)\(")
                             For i = 0 To seq.Length - 1
                                 seq(i) = seq(i).Trim(LTR)
                             Next
 
-                            TMPCnt = CInt(Val(seq(0).Trim(LTR)))
+                            TMPCnt = Math.Max(1, CInt(Val(seq(0).Trim(LTR))))
                         Else
                             TMPCnt = 1
                         End If
@@ -143,16 +145,16 @@ Public Class frmLList
                                     ' and 1.5 s it is 6.0, which gives "1.50+(4.50)".
                                     LTDuty = LTR1 * (TMPCnt * 2 + 2)
                                 End If
-                                ' If one on/off pair takes more than 75% of the period, the n
-                                ' pairs are shrunk to fill 75% of it. A 2 s period with n=1 gives
+                                ' If the n on/off pairs take more than 75% of the period, they
+                                ' are shrunk to fill 75% of it. A 2 s period with n=1 gives
                                 ' "0.75+(1.25)".
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
                                 ' The last dark phase takes whatever is left of the period. With
-                                ' n=3 and a 10 s period this gives 1.50+(1.50) twice, then
-                                ' "1.50+(2.50)", adding up to 10.
+                                ' n=3 and a 10 s period this gives 1.25+(1.25) twice, then
+                                ' "1.25+(3.75)", adding up to 10.
                                 multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTDuty - (LTR1 * 2 * TMPCnt) + LTR1, "#0.00") & ")"
                             Case 3, 18
                                 LTR1 = 2.5
@@ -161,7 +163,7 @@ Public Class frmLList
                                     LTDuty = LTR1 * (TMPCnt * 2 + 2)
                                 End If
                                 ' Very quick uses an 80% limit where the others use 75%.
-                                If LTR1 * 2 > LTDuty * 0.8 Then LTR1 = LTDuty * 0.8 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.8 Then LTR1 = LTDuty * 0.8 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
@@ -172,7 +174,7 @@ Public Class frmLList
                                 If LTDuty = 0 Then
                                     LTDuty = LTR1 * (TMPCnt * 2 + 2)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
@@ -184,7 +186,7 @@ Public Class frmLList
                                 If LTDuty = 0 Then
                                     LTDuty = LTR1 * (TMPCnt * 2 + 2)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
@@ -196,7 +198,7 @@ Public Class frmLList
                                 If LTDuty = 0 Then
                                     LTDuty = LTR1 * (TMPCnt * 2 + 2)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
@@ -214,7 +216,7 @@ Public Class frmLList
                                 If LTDuty = 0 Then
                                     LTDuty = LTR1 * (TMPCnt * 2 + 2)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     ' Here the dark phase comes first and the remainder at the end
                                     ' is a light phase. The leading "+" this leaves is removed at
@@ -231,7 +233,7 @@ Public Class frmLList
                                     ' their default period.
                                     LTDuty = LTR1 * (TMPCnt * 2 + 4)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
@@ -243,7 +245,7 @@ Public Class frmLList
                                 If LTDuty = 0 Then
                                     LTDuty = LTR1 * (TMPCnt * 2 + 4)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
@@ -255,7 +257,7 @@ Public Class frmLList
                                 If LTDuty = 0 Then
                                     LTDuty = LTR1 * (TMPCnt * 2 + 4)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next
@@ -286,7 +288,8 @@ Public Class frmLList
                                 If MorseDur < LTDuty Then
                                     ' if morse list duration is less than tmk. Could check for more than 70 % but not at this stage
                                 Else
-                                    LTR1 = LTDuty / MorseDur
+                                    LTR1 = LTR1 * LTDuty / MorseDur
+                                    MorseDur = LTDuty
                                 End If
                                 ' Every element but the last gets a fixed gap. The last one's dark
                                 ' phase fills out the period, so the 5.6 s example gives
@@ -306,11 +309,11 @@ Public Class frmLList
 
                             Case 13
                                 'gp - group occulting
-                                TMPCnt = CInt(Val(seq(1)))
+                                If seq.Length > 1 Then TMPCnt = CInt(Val(seq(1)))
                                 If LTDuty = 0 Then
                                     LTDuty = LTR1 * (TMPCnt * 2 + 2)
                                 End If
-                                If LTR1 * 2 > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
+                                If LTR1 * 2 * TMPCnt > LTDuty * 0.75 Then LTR1 = LTDuty * 0.75 / (TMPCnt * 2)
                                 For D = 1 To TMPCnt - 1
                                     multmp = multmp & Format$(LTR1, "#0.00") & "+(" & Format$(LTR1, "#0.00") & ")+"
                                 Next

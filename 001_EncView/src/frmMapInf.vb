@@ -108,7 +108,7 @@ Public Class frmMapInf
                     IIf(DSPMs(0).COUN = 2, "Easting/Northing", "Units on the chart/map")) & vbCrLf)
             .AppendText("Coordinate multiplication factor : " & DSPMs(0).COMF & vbCrLf)
             .AppendText("3d (sounding) multiplication factor : " & DSPMs(0).SOMF & vbCrLf)
-            .AppendText("Comment : " & DSIDs(0).COMT & vbCrLf)
+            .AppendText("Comment : " & DSPMs(0).COMT & vbCrLf)
             .SelectedText = ""
         End With
 

@@ -27,8 +27,9 @@ Public Class frmObjList
         ' Rows 160 to 200 map to Objic and ObjIcons entries 0 to 40.
         For i = 160 To 200
             pb.DrawString(Objic(i - 160).name, PB1.Font, Brushes.Black, 5, i * size * 1.2)
-            pb.DrawImage(New Bitmap(MapShow.ObjIcons.Images(i - 160)), _
-                New PointF(250, CInt(i * size * 1.2)))
+            Using icon As New Bitmap(MapShow.ObjIcons.Images(i - 160))
+                pb.DrawImage(icon, New PointF(250, CInt(i * size * 1.2)))
+            End Using
         Next
 
     End Sub

@@ -198,6 +198,10 @@ jmp:
             ' The file name after the 21-character prefix is taken relative to the folder of the
             ' DAT file. With no folder separator, the name is used alone.
             strFilename = Mid(strFilename, 1, j) & Mid(e.Node.Text, 22)
+            If Not IO.File.Exists(strFilename) Then
+                MsgBox("File Not Found: " & strFilename)
+                Exit Sub
+            End If
             InfShow.Text = strFilename
             maxWidth = 0
             g = InfShow.TextBox1.CreateGraphics()
@@ -224,6 +228,10 @@ jmp:
             j = InStrRev(strFilename, IO.Path.DirectorySeparatorChar)
             ' 26 characters of prefix are removed.
             strFilename = Mid(strFilename, 1, j) & Mid(e.Node.Text, 27)
+            If Not IO.File.Exists(strFilename) Then
+                MsgBox("File Not Found: " & strFilename)
+                Exit Sub
+            End If
             Imgshow.Text = strFilename
             Imgshow.Show()
         ElseIf e.Node.Text.StartsWith("ID: ") Then
@@ -255,7 +263,7 @@ jmp:
             If CurrNode.Nodes.Count > 0 Then
                 Text1.Text = Text1.Text & "+---" & CurrNode.Text & vbCrLf
             ElseIf last Then
-                Text1.Text = Text1.Text & "|---" & CurrNode.Text & vbCrLf
+                Text1.Text = Text1.Text & "\---" & CurrNode.Text & vbCrLf
             Else
                 Text1.Text = Text1.Text & "|---" & CurrNode.Text & vbCrLf
             End If

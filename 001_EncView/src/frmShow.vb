@@ -95,6 +95,7 @@ Public Class frmShow
         x2 = (X0 + 180.0F - XOffs) * wfac : y2 = (90.0F - Y0 - YOffs) * hfac
         x3 = (X1 + 180.0F - XOffs) * wfac : y3 = (90.0F - Y1 - YOffs) * hfac
         GG.DrawLine(VPE, x2, y2, x3, y3)
+        GG.Dispose()
 
     End Sub
     Private Sub SetPen()
@@ -408,6 +409,7 @@ Public Class frmShow
 #End Region
     Private Sub frmShow_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         FlashLight = ""
+        RemoveHandler Application.Idle, AddressOf Me.application_Idle
     End Sub
 
     Private Sub frmShow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -475,7 +477,9 @@ Public Class frmShow
                 End Try
             End If
             If OverlayFlag Then
-                e.Graphics.FillRegion(New SolidBrush(Color.FromArgb(63, 63, 31, 31)), OverlayRG)
+                Using br As New SolidBrush(Color.FromArgb(63, 63, 31, 31))
+                    e.Graphics.FillRegion(br, OverlayRG)
+                End Using
             End If
             ' Labels are drawn over the buffer at paint time, so toggling them needs only a
             ' repaint.
@@ -720,12 +724,13 @@ Public Class frmShow
 #Region "Object Icons"
     Private Sub ShowIco(ByRef gr As Graphics, ByVal sx As Integer, ByVal sy As Integer, ByVal o As Integer, ByVal F As Integer)
         ' Static, so one ImageAttributes is shared by every call, separate from the field of the
-        ' same name. A remap set by one call therefore stays in effect for later calls with F =
-        ' -1.
+        ' same name. The remap of an earlier call is cleared, so an icon with F = -1 keeps its
+        ' colours.
         Static imageAttr As New ImageAttributes
         Dim N As Integer
 
         ' White pixels of the icon are recoloured to ColourTable(F).
+        imageAttr.ClearRemapTable()
         If F <> -1 Then
             Dim RemapTable(0) As ColorMap
             RemapTable(0) = New ColorMap
@@ -738,8 +743,10 @@ Public Class frmShow
         ' on sx, sy.
         N = Objic.FindIndex(Function(obj) obj.N = o)
         If N = -1 Then N = 0
-        gr.DrawImage(New Bitmap(ObjIcons.Images(Objic(N).x)), New Rectangle(sx - Objic(N).ox, sy - Objic(N).oy, 16, 16), _
-            0, 0, 16, 16, GraphicsUnit.Pixel, imageAttr)
+        Using icon As New Bitmap(ObjIcons.Images(Objic(N).x))
+            gr.DrawImage(icon, New Rectangle(sx - Objic(N).ox, sy - Objic(N).oy, 16, 16), _
+                0, 0, 16, 16, GraphicsUnit.Pixel, imageAttr)
+        End Using
     End Sub
 #End Region
     Private Sub GetXYMaxMin()
@@ -771,18 +778,17 @@ Public Class frmShow
                     WL = tq.WLON + 180 : If xMin > WL Then xMin = WL
                     WL = tq.ELON + 180 : If xMax < WL Then xMax = WL
 
-                    WL = 180 - (tq.SLAT + 90) : If yMin > WL Then yMin = WL
-                    WL = 180 - (tq.NLAT + 90) : If yMax < WL Then yMax = WL
+                    WL = 180 - (tq.NLAT + 90) : If yMin > WL Then yMin = WL
+                    WL = 180 - (tq.SLAT + 90) : If yMax < WL Then yMax = WL
                     GoTo loop1
                 End If
             Next
 loop1:
         Next
-        ' The y values are 90 minus latitude, so south edges give larger numbers than north edges
-        ' and yMin can end up above yMax. These swaps put min back below max. Example: SLAT 50 and
-        ' NLAT 51 give yMin 40 and yMax 39, swapped to 39 and 40. If no catalog name matched, both
-        ' axes still hold the Single.MaxValue and Single.MinValue starting values, and the swap
-        ' exchanges them.
+        ' The y values are 90 minus latitude, so south edges give larger numbers than north edges:
+        ' yMin comes from the north edges and yMax from the south edges. Example: SLAT 50 and
+        ' NLAT 51 give yMin 39 and yMax 40. If no catalog name matched, both axes still hold the
+        ' Single.MaxValue and Single.MinValue starting values, and the swap exchanges them.
         If xMax < xMin Then wx = xMax : xMax = xMin : xMin = wx
         If yMax < yMin Then wy = yMax : yMax = yMin : yMin = wy
 
@@ -926,7 +932,7 @@ loop1:
         ' Integer halving of the picture size.
         Picturebox1.Width = Picturebox1.Width \ 2
         Picturebox1.Height = Picturebox1.Height \ 2
-        Zoomf \= 2 : lblScale.Text = Zoomf.ToString
+        Zoomf /= 2 : lblScale.Text = Zoomf.ToString
         GetXYZScale()
         SaveSetScroll(SetScroll)
 
@@ -1064,11 +1070,11 @@ loop1:
         Kml &= "<kml xmlns=""http://earth.google.com/kml/2.1"">" & vbCrLf
         Kml &= "<Placemark>" & vbCrLf
         Kml &= "<name>Chart Clickpoint</name>" & vbCrLf
-        Kml &= "<description>" & Name & "</description>" & vbCrLf
+        Kml &= "<description>" & Security.SecurityElement.Escape(Name) & "</description>" & vbCrLf
 
         Kml &= "<Point>" & vbCrLf
         ' KML orders coordinates as longitude, latitude, altitude.
-        Kml &= "<coordinates>" & ClkPointLon.ToString & "," & ClkPointLat.ToString & ",2000</coordinates>" & vbCrLf
+        Kml &= "<coordinates>" & ClkPointLon.ToString(Globalization.CultureInfo.InvariantCulture) & "," & ClkPointLat.ToString(Globalization.CultureInfo.InvariantCulture) & ",2000</coordinates>" & vbCrLf
         Kml &= "</Point>" & vbCrLf
         Kml &= "</Placemark>" & vbCrLf
         Kml &= "</kml>"

@@ -121,9 +121,9 @@ Public Class frmSrcInf
     Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         If TreeView1.SelectedNode.GetNodeCount(True) <> 0 Then Exit Sub 'based on limit* still has children
         Dim SelectedText As String = TreeView1.SelectedNode.Text, tval As String, b As Integer
-        ' Nothing means the full view with all five roots; otherwise this is the FRID-only view,
-        ' which has no VRID root to jump to.
-        If Nodelist Is Nothing Then  'reminder this module global*
+        ' More than one root means the full view with all five roots; otherwise this is the
+        ' FRID-only view, which has no VRID root to jump to.
+        If TreeView1.Nodes.Count > 1 Then
             'user clicks on a name-pointer in the FRID/VRID node
             If SelectedText.StartsWith("NAME") Then
                 ' Skips a four-letter tag plus one separator, so "NAME:17" gives "17".
@@ -331,12 +331,12 @@ Public Class frmSrcInf
             For k As Integer = 1 To indentlevel - 1
                 Text1.Text = Text1.Text & "|   "
             Next
-            ' A node with children is marked "+---" and a leaf "|---".
+            ' A node with children is marked "+---", a leaf "|---", and the last leaf "\---".
             If CurrNode.Nodes.Count > 0 Then
                 Text1.Text = Text1.Text & "+---" & CurrNode.Text & vbCrLf
             Else
                 If last Then
-                    Text1.Text = Text1.Text & "|---" & CurrNode.Text & vbCrLf
+                    Text1.Text = Text1.Text & "\---" & CurrNode.Text & vbCrLf
                 Else
                     Text1.Text = Text1.Text & "|---" & CurrNode.Text & vbCrLf
                 End If

@@ -122,10 +122,14 @@ Public Class JobTests
                 OpenCell()
                 ClickChart(CentreOf(5))
                 Dim since As Date = Now.AddSeconds(-1)
+                ' A culture with a decimal comma, as a user's may be; KML takes points.
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
                 Try
                     MapShow.cmdGE.PerformClick()
                 Catch ex As ComponentModel.Win32Exception
                     ' Mono cannot hand the file to a desktop handler here.
+                Finally
+                    Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
                 End Try
                 Dim kml As String = New DirectoryInfo(Path.GetTempPath).GetFiles("*.kml").Where(Function(f) f.LastWriteTime >= since).OrderBy(Function(f) f.LastWriteTime).Last.FullName
                 Assert.Contains("<coordinates>" & ClkPointLon.ToString & "," & ClkPointLat.ToString & ",2000</coordinates>", File.ReadAllText(kml))
@@ -198,6 +202,12 @@ Public Class JobTests
                 Dim tree As TreeView = Application.OpenForms.OfType(Of frmSrcInf).Single.TreeView1
                 Assert.Equal({"CATD", "DSID", "DSPM", "VRID", "FRID"}, tree.Nodes.Cast(Of TreeNode).Select(Function(t) t.Text))
                 Assert.Equal(22, tree.Nodes(4).Nodes.Count)
+                ' A spatial pointer of a feature: its list opens, and its NAME leads to the record.
+                Dim fspt As TreeNode = tree.Nodes(4).Nodes(Feature(5)).Nodes.Cast(Of TreeNode).First(Function(t) t.Text.StartsWith("FSPT:<"))
+                tree.SelectedNode = fspt
+                tree.SelectedNode = fspt.Nodes(0)
+                Assert.Same(tree.Nodes(3), tree.SelectedNode.Parent)
+                Assert.Equal(tree.Nodes(3).Nodes(CInt(ht(Mid(fspt.Nodes(0).Text, 6)))).Text, tree.SelectedNode.Text)
             End Sub)
     End Sub
 
@@ -208,7 +218,7 @@ Public Class JobTests
                 encstart.cmdLList.PerformClick()
                 Dim rows As DataGridViewRowCollection = EncView.My.MyProject.Forms.frmLList.DataGridView1.Rows
                 Assert.Equal(2, rows.Count)
-                Assert.Equal("1.50+(1.50)+1.50+(1.50)+1.50+(2.50)", rows(0).Cells(11).Value)
+                Assert.Equal("1.25+(1.25)+1.25+(1.25)+1.25+(3.75)", rows(0).Cells(11).Value)
                 Nodelist = New List(Of RegionEntry)
                 rows(0).Selected = True
                 Raise(EncView.My.MyProject.Forms.frmLList.DataGridView1, "OnRowHeaderMouseClick", New DataGridViewCellMouseEventArgs(-1, 0, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
@@ -227,7 +237,7 @@ Public Class JobTests
                 Dim lines() As String = File.ReadAllLines(txt)
                 Assert.Equal(2, lines.Length)
                 Assert.StartsWith("""", lines(0))
-                Assert.Contains(""",""1.50+(1.50)+1.50+(1.50)+1.50+(2.50)"",""", lines(0))
+                Assert.Contains(""",""1.25+(1.25)+1.25+(1.25)+1.25+(3.75)"",""", lines(0))
             End Sub)
     End Sub
 

@@ -112,6 +112,19 @@ Public Class RuleTests
                 Dim area As TreeNode = ObjShow.TreeView1.Nodes.Cast(Of TreeNode).First(Function(t) t.Text = "Restricted area")
                 ObjShow.TreeView1.SelectedNode = area.Nodes.Cast(Of TreeNode).First(Function(t) t.Text = "Pictorial representation: RESTRICT.PNG")
                 Assert.NotNull(Application.OpenForms.OfType(Of frmImgShow).Single.PictureBox1.Image)
+
+                File.Delete(Path.Combine(dir, "TESTWRECK.TXT"))
+                ClickChart(CentreOf(20))
+                wreck = ObjShow.TreeView1.Nodes.Cast(Of TreeNode).First(Function(t) t.Text = "Wreck")
+                Assert.StartsWith("File Not Found", MessageFrom(Sub() ObjShow.TreeView1.SelectedNode = wreck.Nodes.Cast(Of TreeNode).First(Function(t) t.Text = "Textual description: TESTWRECK.TXT")))
+
+                ' With a second cell to the north, the chart reaches from its north edge to the
+                ' first cell's south edge.
+                CATDs.Add(New CATD With {.FILE = "NORTH.000", .NLAT = 50.8, .SLAT = 50.6, .WLON = -1.5, .ELON = -1.1})
+                encstart.txtDATFile.Text &= " ; NORTH.000"
+                encstart.cmdShow.PerformClick()
+                Assert.Equal(180 - (50.8 + 90), CDbl(FieldOf(MapShow, "yMin")), 3)
+                Assert.Equal(180 - (50.2 + 90), CDbl(FieldOf(MapShow, "yMax")), 3)
             End Sub)
     End Sub
 
@@ -152,6 +165,9 @@ Public Class RuleTests
                 OpenCell()
                 ClkPointLat = 0
                 Assert.StartsWith("You must click on a point", MessageFrom(MapShow.cmdGE))
+                encstart.cmdXMLLoad.Enabled = True
+                Assert.StartsWith("File access error", MessageFrom(encstart.cmdXMLLoad))
+                Assert.Equal(Cursors.Default, encstart.Cursor)
                 encstart.cmdLLExport.Enabled = True
                 Assert.StartsWith("You must display the light list", MessageFrom(encstart.cmdLLExport))
             End Sub)
@@ -166,6 +182,18 @@ Public Class RuleTests
                 Dim rows As DataGridViewRowCollection = EncView.My.MyProject.Forms.frmLList.DataGridView1.Rows
                 Assert.Equal("0.80+(0.80)+0.80+(0.80)+0.80+(6.00)", rows(0).Cells(11).Value)
                 Assert.Equal("0.80+(0.80)+1.60+(2.80)", rows(1).Cells(11).Value)
+
+                ' Flashing with an empty group is one flash; group occulting with one group; Morse F.
+                Dim Sequence = Function(Fidn As Integer, LITCHR As String, SIGGRP As String) As String
+                                   SetAttribute(Fidn, 107, LITCHR) : SetAttribute(Fidn, 141, SIGGRP)
+                                   EncView.My.MyProject.Forms.frmLList.Close()
+                                   encstart.cmdLList.PerformClick()
+                                   Return EncView.My.MyProject.Forms.frmLList.DataGridView1.Rows(If(Fidn = 11, 0, 1)).Cells(11).Value
+                               End Function
+                Assert.Equal("0.80+(9.20)", Sequence(11, "9", "()"))
+                Assert.Equal("1.25+(1.25)+1.25+(1.25)+1.25+(3.75)", Sequence(11, "13", "(3)"))
+                SetAttribute(13, 142, "10")
+                Assert.Equal("0.80+(0.80)+0.80+(0.80)+1.60+(0.80)+0.80+(3.60)", Sequence(13, "12", "(F)"))
             End Sub)
     End Sub
 
@@ -194,6 +222,29 @@ Public Class RuleTests
         Assert.Equal(60.04, dist, 2)
         Azimuth(az, dist, 0, 0, 0, -1)
         Assert.Equal(270, az, 3)
+        Azimuth(az, dist, 50.2, -1.3, 50.3, -1.3)
+        Assert.Equal(0, az, 3)
+        Azimuth(az, dist, 50.3, -1.3, 50.2, -1.3)
+        Assert.Equal(180, az, 3)
+        Azimuth(az, dist, 50.22, -1.3, 50.22, -1.3)
+        Assert.Equal(0, dist, 3)
+    End Sub
+
+    <Fact>
+    Public Sub FeaturePointersReachFeaturesWhoseIdHasTheTopBitSet()
+        Run(Sub()
+                ' The buoy's light, feature 13, gets FIDN &H8000000D in its FOID and in the
+                ' buoy's FFPT.
+                Dim dir As String = SelectCell()
+                Dim cell As String = Path.Combine(dir, "TESTCELL.000")
+                Dim bytes() As Byte = File.ReadAllBytes(cell)
+                For i As Integer = 0 To bytes.Length - 8
+                    If bytes(i) = &H26 AndAlso bytes(i + 1) = 2 AndAlso bytes(i + 2) = 13 AndAlso bytes(i + 3) = 0 AndAlso bytes(i + 4) = 0 AndAlso bytes(i + 5) = 0 AndAlso bytes(i + 6) = 1 Then bytes(i + 5) = &H80
+                Next
+                File.WriteAllBytes(cell, bytes)
+                encstart.cmdOpen.PerformClick()
+                Assert.Equal(Feature(13), fht(FRIDs(Feature(12)).FFPTs(0).LNAM))
+            End Sub)
     End Sub
 
     <Fact>

@@ -149,12 +149,19 @@ Public Module Ui
     ''' Clicks Button while a timer waits for the message box that it opens; returns its text.
     ''' </summary>
     Public Function MessageFrom(ByVal Button As Button) As String
+        Return MessageFrom(AddressOf Button.PerformClick)
+    End Function
+
+    ''' <summary>
+    ''' Does Act while a timer waits for the message box that it opens; returns its text.
+    ''' </summary>
+    Public Function MessageFrom(ByVal Act As Action) As String
         Dim text As String = Nothing
         Answer("MessageBoxForm", Sub(f)
                                      text = MessageOf(f)
                                      f.Close()
                                  End Sub)
-        Button.PerformClick()
+        Act()
         Return text
     End Function
 
