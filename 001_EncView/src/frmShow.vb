@@ -729,8 +729,8 @@ Public Class frmShow
         Static imageAttr As New ImageAttributes
         Dim N As Integer
 
-        ' White pixels of the icon are recoloured to ColourTable(F).
         imageAttr.ClearRemapTable()
+        ' White pixels of the icon are recoloured to ColourTable(F).
         If F <> -1 Then
             Dim RemapTable(0) As ColorMap
             RemapTable(0) = New ColorMap
