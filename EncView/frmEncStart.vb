@@ -30,7 +30,7 @@ Partial Public Class frmEncStart
         'Save the window location settings
         My.Settings.Save()
     End Sub
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmEncStart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "ENC/S57 Viewer"
         ColourTableInit()
         ObjTableInit()

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 Public Class frmObjShow
-    Dim InfShow As Form8
+    Dim InfShow As frmTxtShow
     Dim IndentLevel As Integer
     Public Sub restart()
         Dim at As ATTF
@@ -92,7 +92,7 @@ jmp:
             NodeAdd(node.LastNode, FRIDs(fht.Item(dsFFPT.LNAM)))
         Next
     End Sub
-    Private Sub Form7_Closing(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmObjShow_Closing(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If InfShow IsNot Nothing Then
             InfShow.Dispose()
         End If
@@ -192,7 +192,7 @@ jmp:
             TextBox1.Height = vSize.Height + 2 * g.MeasureString("0", Control.DefaultFont).Height
             g.Dispose()
         ElseIf e.Node.Text.StartsWith("Textual description: ") Then
-            InfShow = New Form8
+            InfShow = New frmTxtShow
             strFilename = encstart.txtDATFile.Text
             j = InStrRev(strFilename, IO.Path.DirectorySeparatorChar)
             ' The file name after the 21-character prefix is taken relative to the folder of the

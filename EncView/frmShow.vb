@@ -846,7 +846,7 @@ loop1:
         ZScale = aVerticalMetresInDegree * xDis
     End Sub
 
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmShow_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The panel fills the client area below the button group.
         Panel1.Width = Me.ClientSize.Width : Panel1.Height = Me.ClientSize.Height - Panel1.Top
     End Sub

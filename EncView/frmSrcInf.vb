@@ -309,7 +309,7 @@ Public Class frmSrcInf
     ''' <summary>
     ''' Builds the text in the hidden Text1 box and then puts it on the clipboard.
     ''' </summary>
-    Private Sub CopyToolStripMenuItem_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
         ' REF: http://www.codeproject.com/Articles/13847/Another-article-about-treeview-and-clipboard
         ' paste in notepad++ or TextPad w/ truly monofont (like lucidia consile) 
         indentlevel = 0

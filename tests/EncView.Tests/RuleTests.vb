@@ -105,7 +105,7 @@ Public Class RuleTests
                 ClickChart(CentreOf(20))
                 Dim wreck As TreeNode = ObjShow.TreeView1.Nodes.Cast(Of TreeNode).First(Function(t) t.Text = "Wreck")
                 ObjShow.TreeView1.SelectedNode = wreck.Nodes.Cast(Of TreeNode).First(Function(t) t.Text = "Textual description: TESTWRECK.TXT")
-                Dim text As Form8 = Application.OpenForms.OfType(Of Form8).Single
+                Dim text As frmTxtShow = Application.OpenForms.OfType(Of frmTxtShow).Single
                 Assert.Equal(File.ReadAllText(Path.Combine(dir, "TESTWRECK.TXT")).Trim, text.TextBox1.Text.Trim)
 
                 ClickChart(CentreOf(10))

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Form8
+Partial Class frmTxtShow
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -35,7 +35,7 @@ Partial Class Form8
         Me.TextBox1.Size = New System.Drawing.Size(352, 312)
         Me.TextBox1.TabIndex = 0
         '
-        'Form8
+        'frmTxtShow
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.AutoScroll = True
@@ -46,7 +46,7 @@ Partial Class Form8
         Me.MaximumSize = New System.Drawing.Size(640, 480)
         Me.MinimizeBox = False
         Me.MinimumSize = New System.Drawing.Size(80, 60)
-        Me.Name = "Form8"
+        Me.Name = "frmTxtShow"
         Me.ShowInTaskbar = False
         Me.Text = "Form8"
         Me.ResumeLayout(False)
