@@ -1570,8 +1570,7 @@ Public Module Module1
         Dim acosarg As Double
         Dim cosd As Double
         Dim lat1rad, lat2rad, dlonrad As Double
-        Dim lon1rad, lon2rad As Double
-        Dim sinb, cosb As Double
+        Dim cosb As Double
         ' dpr is a Single, so it holds π/180 to only about seven significant digits. The same
         ' value converts back at the end. Turning it into a Double would shift results in the last
         ' digits.
@@ -1581,8 +1580,6 @@ Public Module Module1
         'Calculate distance
         lat1rad = Fr_Lat * dpr
         lat2rad = To_Lat * dpr
-        lon1rad = Fr_Lon * dpr
-        lon2rad = To_lon * dpr
         dlonrad = (To_lon - Fr_Lon) * dpr
         ' acosarg is the cosine of the central angle between the two points (spherical law of
         ' cosines).
@@ -1628,7 +1625,7 @@ Public Module Module1
     ''' </summary>
     Public Function GetAtrValue(ByVal ATTL As Integer, ByVal ATVL As String) As String
 
-        Dim i, mon, day As Integer
+        Dim mon, day As Integer
         Dim t, c As String
         Dim D1, D2 As Date
 

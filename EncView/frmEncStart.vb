@@ -616,7 +616,7 @@ Partial Public Class frmEncStart
                 Case "COMT" : DSID.COMT = D(I).TAG
             End Select
         Next
-        DSID.ID = CStr(CStr(DSID.RCNM) & CStr(DSID.RCID))
+        DSID.ID = CStr(DSID.RCNM) & CStr(DSID.RCID)
         DSIDs.Add(DSID)
         Return DSID.ID
     End Function
@@ -717,7 +717,7 @@ Partial Public Class frmEncStart
                 Case "RUIN" : VRID.RUIN = D(I).TAG
             End Select
         Next
-        VRID.ID = CStr(CStr(VRID.RCNM) & CStr(VRID.RCID))
+        VRID.ID = CStr(VRID.RCNM) & CStr(VRID.RCID)
         VRIDs.Add(VRID)
         Return VRID.ID
     End Function
@@ -841,7 +841,7 @@ Partial Public Class frmEncStart
                 Case "FIDS" : FRID.FOIDFIDS = D(I).TAG
             End Select
         Next
-        FRID.ID = CStr(CStr(FRID.FOIDAGEN) & CStr(FRID.FOIDFIDN) & CStr(FRID.FOIDFIDS))
+        FRID.ID = CStr(FRID.FOIDAGEN) & CStr(FRID.FOIDFIDN) & CStr(FRID.FOIDFIDS)
         FRIDs.Add(FRID)
         Return FRID.ID
     End Function
@@ -1287,7 +1287,6 @@ Partial Public Class frmEncStart
 
         Bx = New BinaryFormatter
 
-        Hld = New Holdall
         Me.Cursor = Cursors.WaitCursor
 
         Try
@@ -1354,7 +1353,6 @@ Partial Public Class frmEncStart
 
         Fil = txtDATFile.Text
         If Fil = "" Then Exit Sub
-        Dim P As Integer = InStrRev(Fil, ".")
         Fil = Fil.Remove(Fil.Length - 4, 4) & ".DAT"
         ' Create the file to serialize the DataList to...
         Dim fs As FileStream = New FileStream(Fil, FileMode.Create)
@@ -1484,7 +1482,6 @@ Partial Public Class frmEncStart
     Private Sub cmdAddFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFile.Click
         Dim P As Integer
         Dim Fil As String
-        Dim ctf As frmCatalog
         'Operation - assuming the first file has been opened:
         '  Select the ENC to add by selecting the catalog.
         '  Check that this is not the current ENC (No point in adding the same file to the array again.
@@ -1493,7 +1490,6 @@ Partial Public Class frmEncStart
             MsgBox("Use open to display the first ENC before adding a second ENC.")
             Exit Sub
         End If
-        ctf = New frmCatalog
         Adding = True
         lblStatus.Text = "Adding chart file..."
         'Do this bit because the select command sets the text value to "" which starts a recursive call to tis object.

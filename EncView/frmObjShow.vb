@@ -57,7 +57,6 @@ Public Class frmObjShow
             End If
         Next two
 jmp:
-        upNode = New TreeNode
         upNode = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
         For Each two As RegionEntry In Nodelist
             n = two.ptr

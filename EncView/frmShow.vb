@@ -793,7 +793,6 @@ loop1:
         If yMax < yMin Then wy = yMax : yMax = yMin : yMin = wy
 
         XOffs = xMin : YOffs = yMin
-        wx = 0 : wy = 0
     End Sub
     Private Sub GetXYZScale()
         Dim xDis As Single, yDis As Single

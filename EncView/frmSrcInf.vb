@@ -128,8 +128,6 @@ Public Class frmSrcInf
             If SelectedText.StartsWith("NAME") Then
                 ' Skips a four-letter tag plus one separator, so "NAME:17" gives "17".
                 tval = Mid(SelectedText, 6) 'the int address
-                Dim a As TreeNode = TreeView1.SelectedNode.Parent
-                Dim c As TreeNode = a.Parent
                 Dim ptr As Integer = CInt(ht.Item(tval)) '0-based reference where name pointer refers to
                 'jump to that NAME
                 TreeView1.SelectedNode = TreeView1.Nodes(3).Nodes(ptr)
@@ -138,8 +136,6 @@ Public Class frmSrcInf
             End If
             If SelectedText.StartsWith("LNAM") Then
                 tval = Mid(SelectedText, 6) 'the int address
-                Dim a As TreeNode = TreeView1.SelectedNode.Parent
-                Dim c As TreeNode = a.Parent
                 'jump to either beginning of corresponding list
                 TreeView1.SelectedNode = TreeView1.Nodes(4).Nodes(CInt(fht.Item(tval)))
                 TreeView1.SelectedNode.Expand()
