@@ -14,8 +14,8 @@ Public Class frmObjShow
         '
         Me.Cursor = Cursors.WaitCursor
         Me.Text = "Feature Details"
-        For Each two As RegionEntry In Nodelist
-            n = two.ptr
+        For Each entry As RegionEntry In Nodelist
+            n = entry.ptr
             For Each fr In FRIDs.Item(n).FFPTs
                 FoundList.Add(fr.LNAM)
             Next fr
@@ -30,10 +30,10 @@ Public Class frmObjShow
                     End If
                 Next at
             End If
-        Next two
+        Next entry
         'add top level nodes
-        For Each two As RegionEntry In Nodelist
-            n = two.ptr
+        For Each entry As RegionEntry In Nodelist
+            n = entry.ptr
             ' Features listed in FoundList are sub-features of another selected feature. They are
             ' skipped here and appear only nested under their parent through NodeAdd.
             If FoundList.IndexOf(FRIDs.Item(n).ID) = -1 Then
@@ -44,22 +44,22 @@ Public Class frmObjShow
                     NodeAdd(TreeView1.Nodes(TreeView1.Nodes.Count - 1), FRIDs.Item(n))
                 End If
             End If
-        Next two
+        Next entry
         ' All features with OBJL of 200 or more share one "Chart information" root. The GoTo makes
         ' sure that root is added at most once.
-        For Each two As RegionEntry In Nodelist
-            n = two.ptr
+        For Each entry As RegionEntry In Nodelist
+            n = entry.ptr
             If FoundList.IndexOf(FRIDs.Item(n).ID) = -1 Then
                 If FRIDs.Item(n).OBJL >= 200 Then
                     TreeView1.Nodes.Add("Chart information")
                     GoTo jmp
                 End If
             End If
-        Next two
+        Next entry
 jmp:
         upNode = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
-        For Each two As RegionEntry In Nodelist
-            n = two.ptr
+        For Each entry As RegionEntry In Nodelist
+            n = entry.ptr
             If FoundList.IndexOf(FRIDs.Item(n).ID) = -1 Then
                 If FRIDs.Item(n).OBJL >= 200 Then
                     objName = ObjList(FRIDs.Item(n).OBJL)
@@ -68,7 +68,7 @@ jmp:
                     NodeAdd(upNode.Nodes(upNode.Nodes.Count - 1), FRIDs.Item(n))
                 End If
             End If
-        Next two
+        Next entry
         Me.Cursor = Cursors.Default
         ' Nodelist is used up here, and AfterSelect refills it for the source window.
         Nodelist.Clear()
@@ -105,14 +105,14 @@ jmp:
         Dim attrib As Boolean
         Dim Fnode As TreeNode
         Dim n As Integer
-        Dim blnk As String
+        Dim panelText As String
         Dim strArr As String()
         Dim g As Graphics
         Dim rect As Rectangle
         Dim line As String
         Dim vSize As SizeF
         Dim j As Integer
-        Dim currattrib As SizeF
+        Dim lineSize As SizeF
         Dim maxWidth As Integer
         Dim objReader As System.IO.StreamReader
         Dim Imgshow As Form
@@ -168,11 +168,11 @@ jmp:
             ' following pair adds a direction and rate line, so an even number of values must
             ' follow them.
             strArr = Split(e.Node.Text.Substring(28), ",")
-            blnk = strArr(0) & " " & strArr(1) & " " & strArr(2)
+            panelText = strArr(0) & " " & strArr(1) & " " & strArr(2)
             For j = 3 To strArr.Length - 1 Step 2
-                blnk = blnk & Format(Val(strArr(j)), vbCrLf & "Dir: 000") & " " & Format(Val(strArr(j + 1)), "  Rate: ##0.0")
+                panelText = panelText & Format(Val(strArr(j)), vbCrLf & "Dir: 000") & " " & Format(Val(strArr(j + 1)), "  Rate: ##0.0")
             Next j
-            TextBox1.Text = blnk
+            TextBox1.Text = panelText
             rect = e.Node.Bounds
             TextBox1.Location = New Point(rect.Left + 50, rect.Top)
             TextBox1.Visible = True
@@ -208,9 +208,9 @@ jmp:
             Do While objReader.Peek <> -1
                 line = objReader.ReadLine()
                 InfShow.TextBox1.AppendText(line & vbCrLf)
-                currattrib = g.MeasureString(line, Control.DefaultFont)
-                If currattrib.Width > maxWidth Then
-                    maxWidth = currattrib.Width
+                lineSize = g.MeasureString(line, Control.DefaultFont)
+                If lineSize.Width > maxWidth Then
+                    maxWidth = lineSize.Width
                 End If
             Loop
             ' The window width follows the widest line, plus 15 pixels.
@@ -251,12 +251,12 @@ jmp:
         Clipboard.SetDataObject(Text1.Text)
     End Sub
     Public Sub Parsetree(ByVal CurrNode As TreeNode, ByVal last As Boolean)
-        Dim blnk As Integer
+        Dim k As Integer
         Dim j As Integer
         ' Only nodes visible in the tree are written out, but the recursion still walks hidden
         ' children. IndentLevel is restored after each subtree.
         If CurrNode.IsVisible Then
-            For blnk = 1 To IndentLevel - 1
+            For k = 1 To IndentLevel - 1
                 Text1.Text = Text1.Text & "|   "
             Next
             If CurrNode.Nodes.Count > 0 Then

@@ -60,7 +60,7 @@ Public Class frmShow
     Private TextFlag As Boolean
     Private TextList As New List(Of TextItem)
 
-    Private mx As Integer
+    Private mouseX As Integer
     Private mouseY As Integer
     Private MoveFlag As Boolean
     Private mx0 As Integer
@@ -946,7 +946,7 @@ loop1:
     Private Sub PictureBox1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Picturebox1.MouseDown
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            mx = e.X : mouseY = e.Y
+            mouseX = e.X : mouseY = e.Y
             MoveFlag = True
             Picturebox1.Cursor = Cursors.NoMove2D
 
@@ -990,11 +990,11 @@ loop1:
             ' ones, hence Math.Abs. The picture moves with the scroll, so e.X and e.Y are compared
             ' with the position stored after the previous move.
             Panel1.AutoScrollPosition = New Point( _
-            Math.Abs(Panel1.AutoScrollPosition.X) + (mx - e.X), _
+            Math.Abs(Panel1.AutoScrollPosition.X) + (mouseX - e.X), _
             Math.Abs(Panel1.AutoScrollPosition.Y) + (mouseY - e.Y))
             ' This lets the panel repaint while dragging.
             Application.DoEvents()
-            mx = e.X : mouseY = e.Y
+            mouseX = e.X : mouseY = e.Y
         End If
 
     End Sub
@@ -1109,25 +1109,25 @@ loop1:
     ''' half the client width.
     ''' </summary>
     Public Sub SaveSetScroll(ByVal Action As Boolean)
-        Static ddTime As Double = -1, mmTime As Double = -1, oldWidth As Double = 0, hghT As Double = 0
+        Static centreX As Double = -1, centreY As Double = -1, oldWidth As Double = 0, oldHeight As Double = 0
 
         If Action = True Then
             ' AutoScrollPosition reads back negative, hence the minus.
-            ddTime = -Panel1.AutoScrollPosition.X + Panel1.ClientSize.Width / 2
-            mmTime = -Panel1.AutoScrollPosition.Y + Panel1.ClientSize.Height / 2
+            centreX = -Panel1.AutoScrollPosition.X + Panel1.ClientSize.Width / 2
+            centreY = -Panel1.AutoScrollPosition.Y + Panel1.ClientSize.Height / 2
             oldWidth = Picturebox1.Width
-            hghT = Picturebox1.Height
+            oldHeight = Picturebox1.Height
         Else
             ' -1 marks that nothing is saved. Both values return to -1 after a restore, so a
             ' restore with no save since the last one does nothing.
-            If ddTime <> -1 AndAlso mmTime <> -1 Then
-                ddTime = ddTime * (Picturebox1.Width / oldWidth)
-                mmTime = mmTime * (Picturebox1.Height / hghT)
+            If centreX <> -1 AndAlso centreY <> -1 Then
+                centreX = centreX * (Picturebox1.Width / oldWidth)
+                centreY = centreY * (Picturebox1.Height / oldHeight)
                 Panel1.AutoScrollPosition = New Point( _
-                                                ddTime - Panel1.ClientSize.Width / 2, _
-                                                mmTime - Panel1.ClientSize.Height / 2)
-                ddTime = -1
-                mmTime = -1
+                                                centreX - Panel1.ClientSize.Width / 2, _
+                                                centreY - Panel1.ClientSize.Height / 2)
+                centreX = -1
+                centreY = -1
             End If
         End If
     End Sub

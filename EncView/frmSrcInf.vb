@@ -11,7 +11,7 @@ Public Class frmSrcInf
         'Add nodes
         'http://msdn.microsoft.com/en-us/library/system.windows.forms.treeview.aspx
         Me.Cursor = Cursors.WaitCursor
-        Dim vrnoder, catdnoder As TreeNode
+        Dim recordNode, rootNode As TreeNode
         Dim a, b, c As Integer
         ' A non-empty Nodelist gives a view with only a FRID root, one child per entry, and no
         ' other roots.
@@ -42,72 +42,72 @@ Public Class frmSrcInf
         TreeView1.Nodes.Add(New TreeNode("CATD"))
         ' The roots must stay in the order CATD, DSID, DSPM, VRID, FRID; AfterSelect reaches the
         ' VRID records as Nodes(3) and the FRID records as Nodes(4).
-        catdnoder = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
+        rootNode = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
         For b = 0 To CATDs.Count - 1
-            catdnoder.Nodes.Add(New TreeNode(CATDs(b).ID))
-            vrnoder = catdnoder.Nodes(catdnoder.Nodes.Count - 1)
+            rootNode.Nodes.Add(New TreeNode(CATDs(b).ID))
+            recordNode = rootNode.Nodes(rootNode.Nodes.Count - 1)
             ' Element 0 is not added, because the ID serves as the node text; the loop starts at
             ' 1.
-            Dim vridstr() As String = CATDs(b).ToString
-            With vrnoder.Nodes
-                For c = 1 To UBound(vridstr)
-                    .Add(vridstr(c))
+            Dim recordLines() As String = CATDs(b).ToString
+            With recordNode.Nodes
+                For c = 1 To UBound(recordLines)
+                    .Add(recordLines(c))
                 Next
             End With
         Next
 
         TreeView1.Nodes.Add(New TreeNode("DSID"))
-        catdnoder = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
+        rootNode = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
         For b = 0 To DSIDs.Count - 1
-            catdnoder.Nodes.Add(New TreeNode(DSIDs(b).ID))
-            vrnoder = catdnoder.Nodes(catdnoder.Nodes.Count - 1)
-            Dim vridstr() As String = DSIDs(b).ToString
-            With vrnoder.Nodes
-                For c = 1 To UBound(vridstr)
-                    .Add(vridstr(c))
+            rootNode.Nodes.Add(New TreeNode(DSIDs(b).ID))
+            recordNode = rootNode.Nodes(rootNode.Nodes.Count - 1)
+            Dim recordLines() As String = DSIDs(b).ToString
+            With recordNode.Nodes
+                For c = 1 To UBound(recordLines)
+                    .Add(recordLines(c))
                 Next
             End With
         Next
 
         TreeView1.Nodes.Add(New TreeNode("DSPM"))
-        catdnoder = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
+        rootNode = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
         For b = 0 To DSPMs.Count - 1
-            catdnoder.Nodes.Add(New TreeNode(DSPMs(b).ID))
-            vrnoder = catdnoder.Nodes(catdnoder.Nodes.Count - 1)
-            Dim vridstr() As String = DSPMs(b).ToString
-            With vrnoder.Nodes
-                For c = 1 To UBound(vridstr)
-                    .Add(vridstr(c))
+            rootNode.Nodes.Add(New TreeNode(DSPMs(b).ID))
+            recordNode = rootNode.Nodes(rootNode.Nodes.Count - 1)
+            Dim recordLines() As String = DSPMs(b).ToString
+            With recordNode.Nodes
+                For c = 1 To UBound(recordLines)
+                    .Add(recordLines(c))
                 Next
             End With
         Next
 
         TreeView1.Nodes.Add(New TreeNode("VRID"))
-        catdnoder = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
+        rootNode = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
         ' Child i of the VRID root must hold VRIDs(i), since a ht lookup gives a 0-based index
         ' that is used directly as a child position.
         For b = 0 To VRIDs.Count - 1
-            catdnoder.Nodes.Add(New TreeNode(VRIDs(b).ID))
-            vrnoder = catdnoder.Nodes(catdnoder.Nodes.Count - 1)
-            Dim vridstr() As String = VRIDs(b).ToString
-            With vrnoder.Nodes
-                For c = 1 To UBound(vridstr)
-                    .Add(vridstr(c))
+            rootNode.Nodes.Add(New TreeNode(VRIDs(b).ID))
+            recordNode = rootNode.Nodes(rootNode.Nodes.Count - 1)
+            Dim recordLines() As String = VRIDs(b).ToString
+            With recordNode.Nodes
+                For c = 1 To UBound(recordLines)
+                    .Add(recordLines(c))
                 Next
             End With
         Next
 
         'also FRID record
         TreeView1.Nodes.Add(New TreeNode("FRID"))
-        catdnoder = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
+        rootNode = TreeView1.Nodes(TreeView1.Nodes.Count - 1)
         ' Child i of this root must hold FRIDs(i) for the same reason, with fht as the lookup.
         For b = 0 To FRIDs.Count - 1
-            catdnoder.Nodes.Add(New TreeNode(FRIDs(b).ID))
-            vrnoder = catdnoder.Nodes(catdnoder.Nodes.Count - 1)
-            Dim vridstr() As String = FRIDs(b).ToString
-            With vrnoder.Nodes
-                For c = 1 To UBound(vridstr)
-                    .Add(vridstr(c))
+            rootNode.Nodes.Add(New TreeNode(FRIDs(b).ID))
+            recordNode = rootNode.Nodes(rootNode.Nodes.Count - 1)
+            Dim recordLines() As String = FRIDs(b).ToString
+            With recordNode.Nodes
+                For c = 1 To UBound(recordLines)
+                    .Add(recordLines(c))
                 Next
             End With
         Next
@@ -174,13 +174,13 @@ Public Class frmSrcInf
         If SelectedText.EndsWith(">") Then  'one of the pointer fields
             ' The parent is the record node and the grandparent tells which table that record
             ' belongs to.
-            Dim vridnoder As TreeNode = TreeView1.SelectedNode.Parent
-            Dim cridnoder As TreeNode = vridnoder.Parent
-            Dim val As String = vridnoder.Text
+            Dim recordNode As TreeNode = TreeView1.SelectedNode.Parent
+            Dim tableNode As TreeNode = recordNode.Parent
+            Dim val As String = recordNode.Text
             ' A record label such as "VRID:42" is reduced to "42" before the lookup; a label
             ' without a colon at position 5 is used whole.
             If Mid(val, 5, 1) = ":" Then val = Mid(val, 6)
-            Dim tdesc As String = Mid(cridnoder.Text, 1, 4)
+            Dim tdesc As String = Mid(tableNode.Text, 1, 4)
             ' A record under an FSPT or VRPT node is a spatial record, so the nested pointers of
             ' that record are looked up in the VRID table as well.
             If tdesc = "VRID" OrElse tdesc = "FSPT" OrElse tdesc = "VRPT" Then 'lookup in VRID table
