@@ -235,7 +235,7 @@ Public Class cAtrList
             ' ArgumentOutOfRangeException from the base indexer is the expected failure here. Any
             ' exception is caught and turned into "Unknown".
             Try
-                Return CStr(MyBase.Item(index))
+                Return MyBase.Item(index)
             Catch ex As Exception
                 Return "Unknown"
             End Try

@@ -1074,7 +1074,7 @@ Partial Public Class frmEncStart
         'Marked as an error
         Stop
         Dim SB As New System.Text.StringBuilder(80)
-        While B(P) <> &H1F          'Stop at the unit terminator
+        While B(P) <> AscW(UT)          'Stop at the unit terminator
             SB.Append(Chr(B(P)))
             P += 1          'increment the cahr count pointer
         End While
@@ -1093,7 +1093,7 @@ Partial Public Class frmEncStart
         'Used for file names and text strings
         'We are passed a point to the bytes to read in B and a pointer to teh end of the data in P
         Dim SB As New System.Text.StringBuilder(80)
-        While B(P) <> &H1F          'Stop at the unit terminator
+        While B(P) <> AscW(UT)          'Stop at the unit terminator
             SB.Append(Chr(B(P)))
             P += 1          'increment the cahr count pointer
         End While
@@ -1116,7 +1116,7 @@ Partial Public Class frmEncStart
         'Marked as an error
         Stop
         Dim SB As New System.Text.StringBuilder(80)
-        While B(P) <> &H1F          'Stop at the unit terminator
+        While B(P) <> AscW(UT)          'Stop at the unit terminator
             SB.Append(B(P).ToString)
             SB.Append(",")
             P += 1          'increment the cahr count pointer
@@ -1138,7 +1138,7 @@ Partial Public Class frmEncStart
         'They always end with the Unit Terminator
         'We are passed a point to the bytes to read in B and a pointer to teh end of the data in P
         Dim SB As New System.Text.StringBuilder(80)
-        While B(P) <> &H1F          'Stop at the unit terminator
+        While B(P) <> AscW(UT)          'Stop at the unit terminator
             SB.Append(Chr(B(P)))
             P += 1          'increment the cahr count pointer
         End While
