@@ -451,7 +451,6 @@ Partial Public Class frmEncStart
         Dim S As String    'Used to find the Ubound value of flds
         Dim I As Integer
         Dim DRU() As String
-        Dim Cntr As Integer
 
         Dim ARR() As String
         'Read the File Leader, this field containing the length of the file
@@ -461,14 +460,12 @@ Partial Public Class frmEncStart
 
         'Read the header record
         I = S.IndexOf(FT)                           'Find the ID field terminatore in the file leader string
-        Dim Leader As String = S.Substring(0, I)    'Return the first field (file length in cahrs)
         S = S.Substring(I + 1)
 
         'Create a leader record array, do it once
         Reader.BaseStream.Position = 0          'Reset the pointer to the begining of the file
         Dim DDRHdr() As Byte = Reader.ReadBytes(I)
         GetDDRFields(DDRHdr, DDRLeader, DirList)
-        Cntr = 0
         I = S.IndexOf(UT)
         'Gets the Directory - the data is LAbel / Length / Offset / Label / Length / 'Offset'
         S = S.Substring(I + 1)      'Offset further into the string
@@ -509,7 +506,6 @@ Partial Public Class frmEncStart
         Dim K As Integer, L As Integer
         Dim Tx As String
         Dim Hdr() As String = {""}
-        Dim OB() As Byte
         Dim SO As String
         Dim TB1(), TB2() As Byte
         Dim A() As String    'Array used in parsing instruction fields from DDF
@@ -526,7 +522,6 @@ Partial Public Class frmEncStart
 
         'I now have a copy of the entire data record.
         Reader.BaseStream.Seek(FC, SeekOrigin.Begin)    'Move back to the beginning of the data record
-        OB = Reader.ReadBytes(I)
 
         'Read the header record
         I = S.IndexOf(FT)                           'Find the ID field terminatore in the file leader string

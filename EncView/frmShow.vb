@@ -384,10 +384,7 @@ Public Class frmShow
             p1 = PTS(i)
             ds = Math.Sqrt((p0.X - p1.X) * (p0.X - p1.X) + (p0.Y - p1.Y) * (p0.Y - p1.Y))
             Do While ds > s1
-                Dim x1 As Single, y1 As Single, x2 As Single, y2 As Single
-                x1 = p0.X + (p1.X - p0.X) * ((s1 - 5) / ds)
-                y1 = p0.Y + (p1.Y - p0.Y) * ((s1 - 5) / ds)
-
+                Dim x2 As Single, y2 As Single
                 x2 = p0.X + (p1.X - p0.X) * ((s1 + 5) / ds)
                 y2 = p0.Y + (p1.Y - p0.Y) * ((s1 + 5) / ds)
 

@@ -179,7 +179,6 @@ Public Class PatternLine
         Dim PenLength As Single
         Dim ReverseLength As Single
 
-        Dim MinArrayLength As Single
         Dim i As Integer
         Dim j As Integer
         Dim EndLoop As Integer
@@ -201,7 +200,6 @@ Public Class PatternLine
             ' Euclidean distance between the two points. For example, (0,0) to (3,4) gives 5.
             PenLength = Math.Sqrt((pt.PathPoints(1).X - pt.PathPoints(0).X) ^ 2 + (pt.PathPoints(1).Y - pt.PathPoints(0).Y) ^ 2)
         End If
-        MinArrayLength = PLSet.Length
 
         ' All stripe settings are applied to this clone, so the caller's pen keeps its own
         ' compound array, dash style and offset. The clone is disposed at the end of the method.
